@@ -396,7 +396,7 @@ Public Class Form1
 
     Private Sub CoupleCB_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CoupleCB.CheckedChanged
         If CoupleCB.Checked Then
-            LeadNUD.Value = CInt(Math.Asin(LapNUD.Value / 100) * 180 / Math.PI)
+            LapNUD_ValueChanged(sender, e)
             LeadNUD.Enabled = False
         Else
             LeadNUD.Enabled = True
