@@ -13,17 +13,22 @@ Public Class Form1Tests
         Return form
     End Function
 
+    ''' <summary>The box as its Paint handler draws it.</summary>
+    Private Shared Function Painted(ByVal box As PictureBox) As Bitmap
+        Dim picture As New Bitmap(box.Width, box.Height)
+        box.DrawToBitmap(picture, New Rectangle(0, 0, box.Width, box.Height))
+        Return picture
+    End Function
+
     Private Shared Function Argb(ByVal box As PictureBox, ByVal x As Integer, ByVal y As Integer) As Integer
-        Using picture As New Bitmap(box.Width, box.Height)
-            box.DrawToBitmap(picture, New Rectangle(0, 0, box.Width, box.Height))
+        Using picture = Painted(box)
             Return picture.GetPixel(x, y).ToArgb()
         End Using
     End Function
 
     ''' <summary>The indicator diagram's row (440 to a turn) where the thin crank line is drawn.</summary>
     Private Shared Function CrankRow(ByVal form As Form1) As Integer
-        Using picture As New Bitmap(form.PictureBox1.Width, form.PictureBox1.Height)
-            form.PictureBox1.DrawToBitmap(picture, New Rectangle(0, 0, picture.Width, picture.Height))
+        Using picture = Painted(form.PictureBox1)
             For y = 25 To 455
                 If picture.GetPixel(CrankColumn, y).ToArgb() = Color.Black.ToArgb() Then Return 460 - y
             Next
