@@ -158,6 +158,7 @@ Public Class Form1
         g.DrawLine(apen, -160, 0, 160, 0)
         g.DrawLine(apen, 0, 0, 0, -440)
         g.DrawLine(apen, -160, -440, 160, -440)
+        apen.Dispose()
     End Sub
 
     ''' <summary>
@@ -342,21 +343,18 @@ Public Class Form1
     Private Sub LapNUD_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles LapNUD.ValueChanged
         If CoupleCB.Checked Then
             If StephensonRB.Checked Then
-                ' Setting LeadNUD.Value raises LeadNUD_ValueChanged, which recalculates and
-                ' repaints, so this branch does neither itself. Lap 50 gives asin(0.5) = 30°,
-                ' within LeadNUD's maximum of 90.
+                ' Lap 50 gives asin(0.5) = 30°, within LeadNUD's maximum of 90. Laps 24 and 25
+                ' both round to 14°, which raises no LeadNUD_ValueChanged, so the new lap is
+                ' taken up below.
                 LeadNUD.Value = CInt(Math.Asin(LapNUD.Value / 100) * 180 / Math.PI)
             Else
                 LeadNUD.Value = LapNUD.Value
             End If
-        Else
-            CalculateParameters()
-            PictureBox1.Invalidate()
-            PictureBox2.Invalidate()
-            PictureBox3.Invalidate()
-
-
         End If
+        CalculateParameters()
+        PictureBox1.Invalidate()
+        PictureBox2.Invalidate()
+        PictureBox3.Invalidate()
     End Sub
 
     Private Sub LeadNUD_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles LeadNUD.ValueChanged

@@ -112,6 +112,12 @@ Public Class Form1Tests
             Assert.False(form.LeadNUD.Enabled)
             form.LapNUD.Value = 100
             Assert.Equal(90D, form.LeadNUD.Value)
+            ' Laps 24 and 25 both give 14°: the lap band must still widen to column 264.
+            form.LapNUD.Value = 24
+            Assert.Equal(White, Argb(form.PictureBox1, 264, 100))
+            form.LapNUD.Value = 25
+            Assert.Equal(14D, form.LeadNUD.Value)
+            Assert.Equal(Color.Gainsboro.ToArgb(), Argb(form.PictureBox1, 264, 100))
             form.CoupleCB.Checked = False
             Assert.True(form.LeadNUD.Enabled)
 
