@@ -54,6 +54,7 @@ Public Class Form1Tests
     Private Shared ReadOnly Blue As Integer = Color.PowderBlue.ToArgb()
     Private Shared ReadOnly White As Integer = Color.White.ToArgb()
     Private Shared ReadOnly Brown As Integer = Color.Brown.ToArgb()
+    Private Shared ReadOnly Grey As Integer = Color.Gainsboro.ToArgb()
 
     <Fact>
     Public Sub StartShowsStephensonAtNinetyDegrees()
@@ -87,7 +88,7 @@ Public Class Form1Tests
             Assert.Equal(White, Argb(form.PictureBox1, 285, 100))
             Assert.Equal({Pink, Blue}, DiagramStrips(form, 220))
             form.LapNUD.Value = 50
-            Assert.Equal(Color.Gainsboro.ToArgb(), Argb(form.PictureBox1, 285, 100))
+            Assert.Equal(Grey, Argb(form.PictureBox1, 285, 100))
             Assert.Equal({White, Blue}, DiagramStrips(form, 220))
         End Using
     End Sub
@@ -117,7 +118,7 @@ Public Class Form1Tests
             Assert.Equal(White, Argb(form.PictureBox1, 264, 100))
             form.LapNUD.Value = 25
             Assert.Equal(14D, form.LeadNUD.Value)
-            Assert.Equal(Color.Gainsboro.ToArgb(), Argb(form.PictureBox1, 264, 100))
+            Assert.Equal(Grey, Argb(form.PictureBox1, 264, 100))
             form.CoupleCB.Checked = False
             Assert.True(form.LeadNUD.Enabled)
 
