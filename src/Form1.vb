@@ -270,7 +270,7 @@ Public Class Form1
         phase = 2 * Math.PI * phase / 360
         ' Phase 0 points up. The horizontal part, -length sin(phase), has the same sign as the
         ' displacement drawn in PictureBox2, at 70/100 scale.
-        g.DrawLine(vpen, 0.0F, 0.0F, CSng(-length * Math.Sin(phase)), CSng(-length * Math.Cos(phase)))
+        g.DrawLine(vpen, 0, 0, CSng(-length * Math.Sin(phase)), CSng(-length * Math.Cos(phase)))
 
     End Sub
     Private Sub VectorTriangle(ByVal g As Graphics)
