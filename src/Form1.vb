@@ -97,10 +97,8 @@ Public Class Form1
         e.Graphics.FillRectangle(Brushes.Gainsboro, -Lap, -440, 2 * Lap, 440)
         DrawAxes(e.Graphics)
 
-        Dim intStartY As Integer = 0
-
         ' 89 rows of stepsize 5 px cover one turn, 440 px = 360°.
-        For i = intStartY To 440 Step stepsize
+        For i = 0 To 440 Step stepsize
             px1 = Sin(100, i - stepsize / 2)
             px2 = Sin(100, i + stepsize / 2)
             px3 = Sin(100, i)
