@@ -44,7 +44,7 @@ Public Class Form1
     End Sub
 
     Private Sub CalculateParameters()
-        Dim vectorLength As Single
+        Dim eccentricAngle As Single
         Dim vectorAngle As Single
         Dim x, y As Single
 
@@ -53,9 +53,9 @@ Public Class Form1
 
             Lead = LeadNUD.Value
             ' Calculate Valve Phase given lead, lap and reversing values
-            vectorLength = (90 - Lead) * Math.PI / 180
-            x = 100 * Math.Cos(vectorLength)
-            y = ReversingTB.Value * Math.Sin(vectorLength)
+            eccentricAngle = (90 - Lead) * Math.PI / 180
+            x = 100 * Math.Cos(eccentricAngle)
+            y = ReversingTB.Value * Math.Sin(eccentricAngle)
 
             ' Calculate the angle
             ' Check for zero value to avoid a div by zero
@@ -70,19 +70,19 @@ Public Class Form1
             valveamp = Math.Sqrt(Math.Pow(x, 2) + Math.Pow(y, 2))
 
         Else
-            Dim intAngle As Integer = LeadNUD.Value
+            Dim combination As Integer = LeadNUD.Value
 
-            ' Integer division truncates toward zero. Rev 50 with combination 20 gives intCos 40,
-            ' valvephase 180 - 63.4 = 116.6 and valveamp 44.7.
-            Dim intCos As Integer = (ReversingTB.Value * (100 - intAngle)) \ 100
-            If intAngle = 0 Then
-                ' intAngle 0 would divide by zero; with Rev also 0 this gives valvephase 180 and
+            ' Integer division truncates toward zero. Rev 50 with combination 20 gives
+            ' reversingLength 40, valvephase 180 - 63.4 = 116.6 and valveamp 44.7.
+            Dim reversingLength As Integer = (ReversingTB.Value * (100 - combination)) \ 100
+            If combination = 0 Then
+                ' combination 0 would divide by zero; with Rev also 0 this gives valvephase 180 and
                 ' valveamp 0.
                 valvephase = 180 - 90 * Math.Sign(ReversingTB.Value)
             Else
-                valvephase = 180 - 180 * Math.Atan(intCos / intAngle) / Math.PI
+                valvephase = 180 - 180 * Math.Atan(reversingLength / combination) / Math.PI
             End If
-            valveamp = Math.Sqrt(Math.Pow(intCos, 2) + Math.Pow(intAngle, 2))
+            valveamp = Math.Sqrt(Math.Pow(reversingLength, 2) + Math.Pow(combination, 2))
 
 
         End If
@@ -273,7 +273,7 @@ Public Class Form1
     End Sub
     Private Sub VectorTriangle(ByVal g As Graphics)
 
-        Dim forwardPoint, reversePoint, reversingFault, forwardFaultPoint, reverseFaultPoint As PointF
+        Dim forwardPoint, reversePoint, resultantPoint, forwardFullPoint, reverseFullPoint As PointF
         Dim length As Single
 
         ' At Rev 100 the forward eccentric is the full 70 and the reverse one 0; at Rev 0 both are
@@ -281,51 +281,51 @@ Public Class Form1
         length = 70 * (100 + ReversingTB.Value) / 200
         Dim angle As Single = 2 * Math.PI * (pistonphase + 90 + Lead) / 360
         forwardPoint = New PointF(-length * Math.Sin(angle), -length * Math.Cos(angle))
-        forwardFaultPoint = New PointF(-70 * Math.Sin(angle), -70 * Math.Cos(angle))
+        forwardFullPoint = New PointF(-70 * Math.Sin(angle), -70 * Math.Cos(angle))
 
         length = 70 * (100 - ReversingTB.Value) / 200
         angle = 2 * Math.PI * (pistonphase - 90 - Lead) / 360
 
         reversePoint = New PointF(-length * Math.Sin(angle), -length * Math.Cos(angle))
-        reverseFaultPoint = New PointF(-70 * Math.Sin(angle), -70 * Math.Cos(angle))
+        reverseFullPoint = New PointF(-70 * Math.Sin(angle), -70 * Math.Cos(angle))
 
-        ' Add a fault to indicate reversing amount
-        reversingFault = New PointF(forwardPoint.X + reversePoint.X, forwardPoint.Y + reversePoint.Y)
+        ' Add the two to indicate reversing amount
+        resultantPoint = New PointF(forwardPoint.X + reversePoint.X, forwardPoint.Y + reversePoint.Y)
         g.DrawLine(Pens.Black, New PointF(0, 0), forwardPoint)
         g.DrawLine(Pens.Black, New PointF(0, 0), reversePoint)
-        g.DrawLine(Pens.Black, forwardPoint, reversingFault)
-        g.DrawLine(Pens.Black, reversePoint, reversingFault)
+        g.DrawLine(Pens.Black, forwardPoint, resultantPoint)
+        g.DrawLine(Pens.Black, reversePoint, resultantPoint)
 
         ' forwardPoint + reversePoint = f·F + (1 - f)·R with f = (100 + Rev) / 200, so the summed
         ' point always lies on this chord between the two full-length eccentric ends.
-        g.DrawLine(Pens.Black, forwardFaultPoint, reverseFaultPoint)
+        g.DrawLine(Pens.Black, forwardFullPoint, reverseFullPoint)
 
     End Sub
 
     Private Sub VectorTriangle2(ByVal g As Graphics)
 
-        Dim forwardPoint, reversePoint, reversingFault, reverseFaultPoint, forwardFaultPoint As PointF
-        Dim forwardLength, reversingFaultLength As Integer
+        Dim forwardPoint, reversePoint, resultantPoint, reverseFullPoint, forwardFullPoint As PointF
+        Dim forwardLength, reversingLength As Integer
 
         ' Calculate Vector set lengths
         forwardLength = 70 * LeadNUD.Value / 100
         ' Fixed frame with no crank rotation. Combination 20 with Rev 50 gives forwardLength 14
-        ' and reversingFaultLength 70 × 50 × 80 / 10000 = 28.
-        reversingFaultLength = 70 * ReversingTB.Value * (100 - LeadNUD.Value) / 10000
+        ' and reversingLength 70 × 50 × 80 / 10000 = 28.
+        reversingLength = 70 * ReversingTB.Value * (100 - LeadNUD.Value) / 10000
 
-        forwardPoint = New PointF(0, reversingFaultLength)
+        forwardPoint = New PointF(0, reversingLength)
         reversePoint = New PointF(forwardLength, 0)
-        forwardFaultPoint = New PointF(forwardLength, 70 * (100 - LeadNUD.Value) / 100)
-        reverseFaultPoint = New PointF(forwardLength, -70 * (100 - LeadNUD.Value) / 100)
+        forwardFullPoint = New PointF(forwardLength, 70 * (100 - LeadNUD.Value) / 100)
+        reverseFullPoint = New PointF(forwardLength, -70 * (100 - LeadNUD.Value) / 100)
 
-        ' The sum (forwardLength, reversingFaultLength) lies on the vertical line drawn below
-        ' between the two fault points.
-        reversingFault = New PointF(forwardPoint.X + reversePoint.X, forwardPoint.Y + reversePoint.Y)
+        ' The sum (forwardLength, reversingLength) lies on the vertical line drawn below
+        ' between the two full gear points.
+        resultantPoint = New PointF(forwardPoint.X + reversePoint.X, forwardPoint.Y + reversePoint.Y)
         g.DrawLine(Pens.Black, New PointF(0, 0), forwardPoint)
         g.DrawLine(Pens.Black, New PointF(0, 0), reversePoint)
-        g.DrawLine(Pens.Black, forwardPoint, reversingFault)
+        g.DrawLine(Pens.Black, forwardPoint, resultantPoint)
 
-        g.DrawLine(Pens.Black, forwardFaultPoint, reverseFaultPoint)
+        g.DrawLine(Pens.Black, forwardFullPoint, reverseFullPoint)
 
 
     End Sub
